@@ -2,6 +2,8 @@ Option Strict Off
 
 Public Class Startup
     Public Shared Sub Main(CommandLineArguments() As String)
+        ' Rethrows an event handler's exception, with its own stack, out of ShowDialog to the Catch below.
+        AddHandler Application.ThreadException, Sub(sender, e) System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(e.Exception).Throw()
         Using form As New Form1
             Try
                 form.ShowDialog()
