@@ -62,7 +62,7 @@ Public Class FormTests
     Public Sub ExceptionButtonReachesTheFatalCatchInMain()
         Dim before = LogLines().Length
         Dim boxShown As Boolean = False
-        ' The click's exception ends the first timer's loop, so a second timer closes the message box.
+        ' The click lands after the first timer's single tick, so a second timer closes the message box.
         Using closer As New Timer With {.Interval = 1500}
             AddHandler closer.Tick, Sub()
                                         Dim box = FindForm("Fatal error")
