@@ -21,6 +21,6 @@ Public Class Form1
         Dim i As Integer = 0
         ' Decimal division by zero throws DivideByZeroException, so Truncate and CInt are never
         ' reached.
-        Dim result As Integer = CInt(Decimal.Truncate(88D / CDec(i)))
+        Dim result As Integer = CInt(Decimal.Truncate(88D / i))
     End Sub
 End Class
